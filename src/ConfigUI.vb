@@ -32,12 +32,7 @@ Public Class ConfigUI
             Me.uxAccountName.Text = .AccountName
             Me.uxPassword.Text = .Password
             Me.uxServerIp.Text = .ServerIp
-            Me.uxPortNum.Text = .ServerPort
             Me.uxUsername.Text = .Username
-            ' Setting the checkboxes below raises CheckedChanged, which runs UpdatePort. Both
-            ' radio buttons start unchecked, so one always changes here and the loaded port and
-            ' plugin are replaced by the defaults for the stored type and SSL setting.
-            _CurrentPlugin = .Plugin
             Me.uxSSL.Checked = .IsSSLEnabled
 
             ' Parse throws if ServerType is not a MailServerType name or value. Any stored type
@@ -49,6 +44,10 @@ Public Class ConfigUI
                 Me.uxPOP3.Checked = False
                 Me.uxImap.Checked = True
             End If
+            ' Set after the checkboxes: their CheckedChanged runs UpdatePort, which would put the
+            ' defaults for the stored type and SSL setting over the loaded port and plugin.
+            Me.uxPortNum.Text = .ServerPort
+            _CurrentPlugin = .Plugin
         End With
         uxConfig = Nothing
         uxSetting = Nothing

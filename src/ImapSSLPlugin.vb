@@ -77,7 +77,7 @@ Public Class ImapSSLPlugin : Implements IMailNotifyPlugin
                 'GET SERVER RESPONSE
                 Dim response As String = strmReader.ReadLine
                 ShowStatus(String.Format("RESPONSE :{0}", response))
-                Dim tmp As String = response.Replace("* STATUS ""INBOX"" (UNSEEN", "")
+                Dim tmp As String = response.Substring(response.IndexOf("(UNSEEN") + 7)
                 tmp = tmp.Replace(")", "")
                 _NewMessageCount = Integer.Parse(tmp)
 

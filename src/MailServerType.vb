@@ -1,0 +1,4 @@
+Public Enum MailServerType
+    POP3
+    IMAP
+End Enum

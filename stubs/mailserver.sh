@@ -10,7 +10,7 @@ command -v dovecot >/dev/null && command -v cert-sync >/dev/null ||
     apt-get install -y --no-install-recommends dovecot-imapd dovecot-pop3d openssl ca-certificates ca-certificates-mono
 mkdir -p $DIR
 
-if [ ! -f /usr/local/share/ca-certificates/mailnotify-localhost.crt ]; then
+if [ ! -f $DIR/key.pem ]; then
     openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj /CN=localhost \
         -addext subjectAltName=DNS:localhost -keyout $DIR/key.pem -out $DIR/cert.pem 2>/dev/null
     cp $DIR/cert.pem /usr/local/share/ca-certificates/mailnotify-localhost.crt

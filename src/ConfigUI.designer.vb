@@ -114,7 +114,7 @@ Partial Class ConfigUI
         'uxPortNum
         '
         Me.uxPortNum.Location = New System.Drawing.Point(143, 122)
-        Me.uxPortNum.MaxLength = 3
+        Me.uxPortNum.MaxLength = 5
         Me.uxPortNum.Name = "uxPortNum"
         Me.uxPortNum.Size = New System.Drawing.Size(40, 23)
         Me.uxPortNum.TabIndex = 7
@@ -201,6 +201,7 @@ Partial Class ConfigUI
         'uxPOP3
         '
         Me.uxPOP3.AutoSize = True
+        Me.uxPOP3.Checked = True
         Me.uxPOP3.Location = New System.Drawing.Point(143, 59)
         Me.uxPOP3.Name = "uxPOP3"
         Me.uxPOP3.Size = New System.Drawing.Size(54, 19)

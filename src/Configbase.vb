@@ -55,6 +55,10 @@ Public Class Configbase(Of T As New)
                 End If
             End If
         Next
+        _Settings.Close()
+        If _Accounts IsNot Nothing Then _Accounts.Close()
+        _MailNotifyKey.Close()
+        _SoftwareKey.Close()
         Return cfg
     End Function
 
@@ -68,6 +72,9 @@ Public Class Configbase(Of T As New)
             Dim cfg As New Configbase(Of T)(Account)
             configs.Add(cfg.ReadSettings)
         Next
+        accounts.Close()
+        MailNotify.Close()
+        soft.Close()
         Return configs
     End Function
 End Class

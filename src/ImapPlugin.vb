@@ -59,7 +59,7 @@ Public Class ImapPlugin : Implements IMailNotifyPlugin
                 End If
 
                 'GET SERVER RESPONSE
-                HasError = CheckError(strmReader.ReadLine)
+                If Not HasError Then HasError = CheckError(strmReader.ReadLine)
 
 
                 If Not HasError Then
@@ -72,11 +72,13 @@ Public Class ImapPlugin : Implements IMailNotifyPlugin
 
 
                 'GET SERVER RESPONSE
-                Dim response As String = strmReader.ReadLine
-                ShowStatus(String.Format("RESPONSE :{0}", response))
-                Dim tmp As String = response.Substring(response.IndexOf("(UNSEEN") + 7)
-                tmp = tmp.Replace(")", "")
-                _NewMessageCount = Integer.Parse(tmp)
+                If Not HasError Then
+                    Dim response As String = strmReader.ReadLine
+                    ShowStatus(String.Format("RESPONSE :{0}", response))
+                    Dim tmp As String = response.Substring(response.IndexOf("(UNSEEN") + 7)
+                    tmp = tmp.Replace(")", "")
+                    _NewMessageCount = Integer.Parse(tmp)
+                End If
 
 
                 cmd = "? LOGOUT "
@@ -92,6 +94,8 @@ Public Class ImapPlugin : Implements IMailNotifyPlugin
             End With
         Catch ex As Exception
             ErrorHandler(ex)
+        Finally
+            client.Close()
         End Try
     End Sub
 
@@ -122,6 +126,7 @@ Public Class ImapPlugin : Implements IMailNotifyPlugin
             End If
         Catch ex As Exception
             ErrorHandler(ex)
+            HasError = True
         End Try
         Return HasError
     End Function

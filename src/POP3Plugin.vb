@@ -61,7 +61,7 @@ Public Class POP3Plugin : Implements IMailNotifyPlugin
                 End If
 
                 'GET SERVER RESPONSE
-                HasError = CheckError(strmReader.ReadLine)
+                If Not HasError Then HasError = CheckError(strmReader.ReadLine)
                 If Not HasError Then
                     'SEND PASSWORD
                     cmd = String.Format("PASS {0}", _Settings.Password)
@@ -71,7 +71,7 @@ Public Class POP3Plugin : Implements IMailNotifyPlugin
                 End If
 
                 'GET SERVER RESPONSE
-                HasError = CheckError(strmReader.ReadLine)
+                If Not HasError Then HasError = CheckError(strmReader.ReadLine)
 
                 If Not HasError Then
                     'SEND STAT COMMAND
@@ -83,10 +83,12 @@ Public Class POP3Plugin : Implements IMailNotifyPlugin
 
 
                 'GET SERVER RESPONSE
-                Dim response As String = strmReader.ReadLine
-                ShowStatus(String.Format("RESPONSE :{0}", response))
-                Dim tmp As String = response.Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)(1)
-                _NewMessageCount = Integer.Parse(tmp)
+                If Not HasError Then
+                    Dim response As String = strmReader.ReadLine
+                    ShowStatus(String.Format("RESPONSE :{0}", response))
+                    Dim tmp As String = response.Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)(1)
+                    _NewMessageCount = Integer.Parse(tmp)
+                End If
 
 
                 cmd = "QUIT "
@@ -102,6 +104,8 @@ Public Class POP3Plugin : Implements IMailNotifyPlugin
             End With
         Catch ex As Exception
             ErrorHandler(ex)
+        Finally
+            client.Close()
         End Try
     End Sub
 
@@ -129,6 +133,7 @@ Public Class POP3Plugin : Implements IMailNotifyPlugin
             End If
         Catch ex As Exception
             ErrorHandler(ex)
+            HasError = True
         End Try
         Return HasError
     End Function

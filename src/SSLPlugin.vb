@@ -56,14 +56,14 @@ Public Class SSLPlugin : Implements IMailNotifyPlugin
                     strmWriter.Flush()
                 End If
 
-                HasError = CheckError(strmReader.ReadLine)
+                If Not HasError Then HasError = CheckError(strmReader.ReadLine)
                 If Not HasError Then
                     'SEND PASSWORD & GET RESPONSE
                     strmWriter.WriteLine(String.Format("PASS {0}", _Settings.Password))
                     strmWriter.Flush()
                 End If
 
-                HasError = CheckError(strmReader.ReadLine)
+                If Not HasError Then HasError = CheckError(strmReader.ReadLine)
 
                 If Not HasError Then
                     'SEND STAT COMMAND AND GET RESPONSE
@@ -71,9 +71,11 @@ Public Class SSLPlugin : Implements IMailNotifyPlugin
                     strmWriter.Flush()
                 End If
 
-                Dim response As String = strmReader.ReadLine
-                Dim tmp As String = response.Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)(1)
-                _NewMessageCount = Integer.Parse(tmp)
+                If Not HasError Then
+                    Dim response As String = strmReader.ReadLine
+                    Dim tmp As String = response.Split(New String() {" "}, StringSplitOptions.RemoveEmptyEntries)(1)
+                    _NewMessageCount = Integer.Parse(tmp)
+                End If
 
                 strmWriter.WriteLine("Quit ")
                 strmWriter.Flush()
@@ -85,6 +87,8 @@ Public Class SSLPlugin : Implements IMailNotifyPlugin
             End With
         Catch ex As Exception
             ErrorHandler(ex)
+        Finally
+            client.Close()
         End Try
     End Sub
 
@@ -112,6 +116,7 @@ Public Class SSLPlugin : Implements IMailNotifyPlugin
             End If
         Catch ex As Exception
             ErrorHandler(ex)
+            HasError = True
         End Try
         Return HasError
     End Function

@@ -4,12 +4,17 @@ Public Class ConfigUITests
         dialog.uxSave.PerformClick()
     End Sub
 
-    <Fact>
-    Public Sub NewImapSSLAccountSavesPort993AndItsPlugin()
+    Private Shared Function NewAccountDialog() As ConfigUI
         Dim dialog As New ConfigUI()
         dialog.uxAccountName.Text = "DialogTest"
         dialog.uxServerIp.Text = "localhost"
         dialog.uxUsername.Text = "test"
+        Return dialog
+    End Function
+
+    <Fact>
+    Public Sub NewImapSSLAccountSavesPort993AndItsPlugin()
+        Dim dialog As ConfigUI = NewAccountDialog()
         dialog.uxImap.Checked = True
         dialog.uxSSL.Checked = True
         Try
@@ -19,6 +24,20 @@ Public Class ConfigUITests
             Assert.Equal("MailNotify.IMapSSLPlugin", saved.Plugin)
             Assert.Equal("1", saved.ServerType)
             Assert.True(saved.IsSSLEnabled)
+        Finally
+            EngineTests.DeleteAccount("DialogTest")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub NewAccountWithTypeUntouchedIsSavedAsPOP3()
+        Dim dialog As ConfigUI = NewAccountDialog()
+        Try
+            ClickOK(dialog)
+            Dim saved As AccountSettings = New Configbase(Of AccountSettings)("DialogTest").ReadSettings
+            Assert.Equal("0", saved.ServerType)
+            Assert.Equal("110", saved.ServerPort)
+            Assert.Equal("MailNotify.POP3Plugin", saved.Plugin)
         Finally
             EngineTests.DeleteAccount("DialogTest")
         End Try

@@ -1,9 +1,9 @@
 Public Class EngineTests
     ''' <summary>Stores an account for the local mail server as ConfigUI stores it.</summary>
-    Friend Shared Sub StoreAccount(ByVal name As String, ByVal port As String, ByVal plugin As String)
+    Friend Shared Sub StoreAccount(ByVal name As String, ByVal port As String, ByVal plugin As String, Optional ByVal password As String = "test")
         Dim config As New Configbase(Of AccountSettings)(name)
         config.SaveSettings(New AccountSettings With {.AccountName = name, .ServerIp = "localhost", .ServerPort = port,
-            .Username = "test", .Password = "test", .Plugin = plugin, .IsSSLEnabled = plugin.Contains("SSL"),
+            .Username = "test", .Password = password, .Plugin = plugin, .IsSSLEnabled = plugin.Contains("SSL"),
             .ServerType = If(plugin.Contains("IMap"), MailServerType.IMAP, MailServerType.POP3)})
     End Sub
 
@@ -29,6 +29,22 @@ Public Class EngineTests
     <InlineData("993", "MailNotify.IMapSSLPlugin")>
     Public Sub EachPluginCountsTheThreeNewMessages(ByVal port As String, ByVal plugin As String)
         Assert.Equal(3, NewMails(port, plugin))
+    End Sub
+
+    <Theory>
+    <InlineData("110", "MailNotify.POP3Plugin")>
+    <InlineData("995", "MailNotify.SSLPlugin")>
+    <InlineData("143", "MailNotify.IMapPlugin")>
+    <InlineData("993", "MailNotify.IMapSSLPlugin")>
+    Public Sub RejectedLoginGivesNoMailWithoutWaitingForTheServer(ByVal port As String, ByVal plugin As String)
+        StoreAccount("EngineTest", port, plugin, "wrong")
+        Try
+            Dim check As Threading.Tasks.Task(Of Integer) = Threading.Tasks.Task.Run(Function() New Engine("EngineTest").NewMails)
+            Assert.True(check.Wait(TimeSpan.FromSeconds(20)))
+            Assert.Equal(0, check.Result)
+        Finally
+            DeleteAccount("EngineTest")
+        End Try
     End Sub
 
     <Fact>

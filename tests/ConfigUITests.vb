@@ -1,8 +1,10 @@
 Public Class ConfigUITests
-    Private Shared Sub ClickOK(ByVal dialog As ConfigUI)
+    ''' <summary>Clicks OK and reads back what the dialog stored.</summary>
+    Private Shared Function SavedByOK(ByVal dialog As ConfigUI) As AccountSettings
         dialog.Show()
         dialog.uxSave.PerformClick()
-    End Sub
+        Return New Configbase(Of AccountSettings)("DialogTest").ReadSettings
+    End Function
 
     Private Shared Function NewAccountDialog() As ConfigUI
         Dim dialog As New ConfigUI()
@@ -18,8 +20,7 @@ Public Class ConfigUITests
         dialog.uxImap.Checked = True
         dialog.uxSSL.Checked = True
         Try
-            ClickOK(dialog)
-            Dim saved As AccountSettings = New Configbase(Of AccountSettings)("DialogTest").ReadSettings
+            Dim saved As AccountSettings = SavedByOK(dialog)
             Assert.Equal("993", saved.ServerPort)
             Assert.Equal("MailNotify.IMapSSLPlugin", saved.Plugin)
             Assert.Equal("1", saved.ServerType)
@@ -33,8 +34,7 @@ Public Class ConfigUITests
     Public Sub NewAccountWithTypeUntouchedIsSavedAsPOP3()
         Dim dialog As ConfigUI = NewAccountDialog()
         Try
-            ClickOK(dialog)
-            Dim saved As AccountSettings = New Configbase(Of AccountSettings)("DialogTest").ReadSettings
+            Dim saved As AccountSettings = SavedByOK(dialog)
             Assert.Equal("0", saved.ServerType)
             Assert.Equal("110", saved.ServerPort)
             Assert.Equal("MailNotify.POP3Plugin", saved.Plugin)
@@ -51,8 +51,7 @@ Public Class ConfigUITests
             Assert.Equal("109", dialog.uxPortNum.Text)
             Assert.True(dialog.uxPOP3.Checked)
             Assert.False(dialog.uxAccountName.Enabled)
-            ClickOK(dialog)
-            Dim saved As AccountSettings = New Configbase(Of AccountSettings)("DialogTest").ReadSettings
+            Dim saved As AccountSettings = SavedByOK(dialog)
             Assert.Equal("109", saved.ServerPort)
             Assert.Equal("MailNotify.POP3Plugin", saved.Plugin)
         Finally

@@ -11,8 +11,9 @@ Public Class EngineTests
         Call New Configbase(Of AccountSettings)().DeleteAccount(name)
     End Sub
 
-    Private Shared Function NewMails(ByVal port As String, ByVal plugin As String, Optional ByVal statuses As List(Of String) = Nothing) As Integer
-        StoreAccount("EngineTest", port, plugin)
+    Private Shared Function NewMails(ByVal port As String, ByVal plugin As String, Optional ByVal statuses As List(Of String) = Nothing,
+                                     Optional ByVal password As String = "test") As Integer
+        StoreAccount("EngineTest", port, plugin, password)
         Try
             Dim checker As New Engine("EngineTest")
             If statuses IsNot Nothing Then AddHandler checker.StatusUpdated, AddressOf statuses.Add
@@ -37,14 +38,9 @@ Public Class EngineTests
     <InlineData("143", "MailNotify.IMapPlugin")>
     <InlineData("993", "MailNotify.IMapSSLPlugin")>
     Public Sub RejectedLoginGivesNoMailWithoutWaitingForTheServer(ByVal port As String, ByVal plugin As String)
-        StoreAccount("EngineTest", port, plugin, "wrong")
-        Try
-            Dim check As Threading.Tasks.Task(Of Integer) = Threading.Tasks.Task.Run(Function() New Engine("EngineTest").NewMails)
-            Assert.True(check.Wait(TimeSpan.FromSeconds(20)))
-            Assert.Equal(0, check.Result)
-        Finally
-            DeleteAccount("EngineTest")
-        End Try
+        Dim check As Threading.Tasks.Task(Of Integer) = Threading.Tasks.Task.Run(Function() NewMails(port, plugin, Nothing, "wrong"))
+        Assert.True(check.Wait(TimeSpan.FromSeconds(20)))
+        Assert.Equal(0, check.Result)
     End Sub
 
     <Fact>

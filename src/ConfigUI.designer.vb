@@ -31,13 +31,13 @@ Partial Class ConfigUI
         Me.uxPortNum = New System.Windows.Forms.TextBox()
         Me.uxUsername = New System.Windows.Forms.TextBox()
         Me.uxAccountName = New System.Windows.Forms.TextBox()
-        Me.Label7 = New System.Windows.Forms.Label()
+        Me.lblAccountName = New System.Windows.Forms.Label()
         Me.uxServerIp = New System.Windows.Forms.TextBox()
         Me.lblServerName = New System.Windows.Forms.Label()
         Me.uxCancel = New System.Windows.Forms.Button()
         Me.uxSave = New System.Windows.Forms.Button()
         Me.uxExportAccount = New System.Windows.Forms.Button()
-        Me.Label1 = New System.Windows.Forms.Label()
+        Me.lblServerType = New System.Windows.Forms.Label()
         Me.uxPOP3 = New System.Windows.Forms.RadioButton()
         Me.uxImap = New System.Windows.Forms.RadioButton()
         Me.plContents.SuspendLayout()
@@ -47,7 +47,7 @@ Partial Class ConfigUI
         '
         Me.plContents.Controls.Add(Me.uxImap)
         Me.plContents.Controls.Add(Me.uxPOP3)
-        Me.plContents.Controls.Add(Me.Label1)
+        Me.plContents.Controls.Add(Me.lblServerType)
         Me.plContents.Controls.Add(Me.uxSSL)
         Me.plContents.Controls.Add(Me.lblPassword)
         Me.plContents.Controls.Add(Me.lblPort)
@@ -56,7 +56,7 @@ Partial Class ConfigUI
         Me.plContents.Controls.Add(Me.uxPortNum)
         Me.plContents.Controls.Add(Me.uxUsername)
         Me.plContents.Controls.Add(Me.uxAccountName)
-        Me.plContents.Controls.Add(Me.Label7)
+        Me.plContents.Controls.Add(Me.lblAccountName)
         Me.plContents.Controls.Add(Me.uxServerIp)
         Me.plContents.Controls.Add(Me.lblServerName)
         Me.plContents.Location = New System.Drawing.Point(6, 8)
@@ -136,14 +136,14 @@ Partial Class ConfigUI
         Me.uxAccountName.Size = New System.Drawing.Size(190, 23)
         Me.uxAccountName.TabIndex = 1
         '
-        'Label7
+        'lblAccountName
         '
-        Me.Label7.AutoSize = True
-        Me.Label7.Location = New System.Drawing.Point(30, 16)
-        Me.Label7.Name = "Label7"
-        Me.Label7.Size = New System.Drawing.Size(93, 15)
-        Me.Label7.TabIndex = 0
-        Me.Label7.Text = "&Account Name :"
+        Me.lblAccountName.AutoSize = True
+        Me.lblAccountName.Location = New System.Drawing.Point(30, 16)
+        Me.lblAccountName.Name = "lblAccountName"
+        Me.lblAccountName.Size = New System.Drawing.Size(93, 15)
+        Me.lblAccountName.TabIndex = 0
+        Me.lblAccountName.Text = "&Account Name :"
         '
         'uxServerIp
         '
@@ -190,13 +190,13 @@ Partial Class ConfigUI
         Me.uxExportAccount.Text = "&Export Account..."
         Me.uxExportAccount.UseVisualStyleBackColor = True
         '
-        'Label1
+        'lblServerType
         '
-        Me.Label1.Location = New System.Drawing.Point(10, 48)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(125, 40)
-        Me.Label1.TabIndex = 16
-        Me.Label1.Text = "&Type of Incoming server you are using :"
+        Me.lblServerType.Location = New System.Drawing.Point(10, 48)
+        Me.lblServerType.Name = "lblServerType"
+        Me.lblServerType.Size = New System.Drawing.Size(125, 40)
+        Me.lblServerType.TabIndex = 16
+        Me.lblServerType.Text = "&Type of Incoming server you are using :"
         '
         'uxPOP3
         '
@@ -258,10 +258,10 @@ Partial Class ConfigUI
     Friend WithEvents uxCancel As System.Windows.Forms.Button
     Friend WithEvents uxSave As System.Windows.Forms.Button
     Friend WithEvents uxAccountName As System.Windows.Forms.TextBox
-    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents lblAccountName As System.Windows.Forms.Label
     Friend WithEvents uxSSL As System.Windows.Forms.CheckBox
     Friend WithEvents uxExportAccount As System.Windows.Forms.Button
     Friend WithEvents uxPOP3 As System.Windows.Forms.RadioButton
-    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblServerType As System.Windows.Forms.Label
     Friend WithEvents uxImap As System.Windows.Forms.RadioButton
 End Class

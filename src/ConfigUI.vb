@@ -22,13 +22,13 @@ Public Class ConfigUI
     'Private Methods
     Private Sub LoadSettings()
         'Private local variables
-        Dim uxConfig As Configbase(Of AccountSettings)
-        Dim uxSetting As AccountSettings
+        Dim config As Configbase(Of AccountSettings)
+        Dim setting As AccountSettings
 
         'Initialization of local variables
-        uxConfig = New Configbase(Of AccountSettings)(_CurrentAccount)
-        uxSetting = uxConfig.ReadSettings
-        With uxSetting
+        config = New Configbase(Of AccountSettings)(_CurrentAccount)
+        setting = config.ReadSettings
+        With setting
             Me.uxAccountName.Text = .AccountName
             Me.uxPassword.Text = .Password
             Me.uxServerIp.Text = .ServerIp
@@ -49,8 +49,8 @@ Public Class ConfigUI
             Me.uxPortNum.Text = .ServerPort
             _CurrentPlugin = .Plugin
         End With
-        uxConfig = Nothing
-        uxSetting = Nothing
+        config = Nothing
+        setting = Nothing
     End Sub
 
     'Public Constructors
@@ -107,8 +107,8 @@ Public Class ConfigUI
 
     Private Sub uxSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles uxSave.Click
         'Private variables
-        Dim uxConfig As Configbase(Of AccountSettings)
-        Dim uxSetting As AccountSettings
+        Dim config As Configbase(Of AccountSettings)
+        Dim setting As AccountSettings
 
         'Initialization of local variables
         If uxAccountName.TextLength <= 0 Then
@@ -132,8 +132,8 @@ Public Class ConfigUI
             uxUsername.Focus()
             Exit Sub
         End If
-        uxSetting = New AccountSettings
-        With uxSetting
+        setting = New AccountSettings
+        With setting
             .AccountName = uxAccountName.Text
             .Password = uxPassword.Text
             .ServerIp = uxServerIp.Text
@@ -148,8 +148,8 @@ Public Class ConfigUI
             End If
         End With
         'Provide setting save function and call it
-        uxConfig = New Configbase(Of AccountSettings)(Me.uxAccountName.Text)
-        uxConfig.SaveSettings(uxSetting)
+        config = New Configbase(Of AccountSettings)(Me.uxAccountName.Text)
+        config.SaveSettings(setting)
 
         'Close the UI
         Me.Close()
@@ -161,12 +161,12 @@ Public Class ConfigUI
     ''' </summary>
     Private Sub uxExportAccount_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles uxExportAccount.Click
         'Private variables
-        Dim uxFileName As String = String.Empty
-        Dim uxSetting As AccountSettings
+        Dim fileName As String = String.Empty
+        Dim setting As AccountSettings
 
         'Initialiazation of variable
-        Using uxFileSelector As New SaveFileDialog()
-            With uxFileSelector
+        Using fileSelector As New SaveFileDialog()
+            With fileSelector
                 .AddExtension = True
                 .AutoUpgradeEnabled = False
                 .CheckPathExists = True
@@ -180,10 +180,10 @@ Public Class ConfigUI
                 .Title = "Export Config"
                 ' Cancelling the dialog writes nothing.
                 If .ShowDialog() = Windows.Forms.DialogResult.OK Then
-                    uxFileName = .FileName
+                    fileName = .FileName
                     'Export the config
-                    uxSetting = New AccountSettings
-                    With uxSetting
+                    setting = New AccountSettings
+                    With setting
                         .AccountName = Me.uxAccountName.Text
                         .Password = Me.uxPassword.Text
                         .ServerIp = Me.uxServerIp.Text
@@ -196,7 +196,7 @@ Public Class ConfigUI
                         Else
                             .ServerType = MailServerType.IMAP
                         End If
-                        .SaveConfig(uxFileName)
+                        .SaveConfig(fileName)
                     End With
                 End If
             End With

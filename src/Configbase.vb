@@ -1,7 +1,6 @@
 Imports Microsoft.Win32
 Imports System.Reflection
 Imports Microsoft.VisualBasic
-Imports System.ComponentModel
 
 Public Class Configbase(Of T As New)
     Private _SoftwareKey As RegistryKey
@@ -44,7 +43,6 @@ Public Class Configbase(Of T As New)
 
     Public Function ReadSettings() As T
         Dim cfg As New T
-        Dim tc As New TypeConverter
 
         For Each prop As PropertyInfo In GetType(T).GetProperties
             If prop.CanWrite Then

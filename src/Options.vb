@@ -2,7 +2,7 @@ Public Class Options
     Sub New()
 
     End Sub
-    Private _TimerInterval As Integer = 5
+    Private _TimeInterval As Integer = 5
     Private _ApplicationPath As String = String.Empty
     Private _ExecuteOnStartUp As Boolean = False
     Private _PlaySound As Boolean = False
@@ -20,10 +20,10 @@ Public Class Options
 
     Property TimeInterval() As Integer
         Get
-            Return _TimerInterval
+            Return _TimeInterval
         End Get
         Set(ByVal value As Integer)
-            _TimerInterval = value
+            _TimeInterval = value
         End Set
     End Property
 

@@ -11,20 +11,19 @@ Public Class Engine
 
     Private Function LoadPlugin() As IMailNotifyPlugin
         Dim asm As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly
-        Dim mc As IMailNotifyPlugin = DirectCast(asm.CreateInstance(_Settings.Plugin, True), IMailNotifyPlugin)
-        Return mc
+        Return DirectCast(asm.CreateInstance(_Settings.Plugin, True), IMailNotifyPlugin)
     End Function
 
     Public ReadOnly Property NewMails() As Integer
         Get
             Dim messages As Integer = 0
-            Dim pi As IMailNotifyPlugin = LoadPlugin()
-            AddHandler pi.StatusChanged, AddressOf Me.StatusChanged
-            pi.Initialize(Nothing)
+            Dim plugin As IMailNotifyPlugin = LoadPlugin()
+            AddHandler plugin.StatusChanged, AddressOf Me.StatusChanged
+            plugin.Initialize(Nothing)
 
-            pi.CheckMail(_AccountName)
-            If pi.Exception Is Nothing Then
-                messages = pi.NewMailCount
+            plugin.CheckMail(_AccountName)
+            If plugin.Exception Is Nothing Then
+                messages = plugin.NewMailCount
             End If
             Return messages
         End Get

@@ -40,9 +40,9 @@ Public Class ImapPlugin : Implements IMailNotifyPlugin
             With client
                 ShowStatus(String.Format("{1}CONNECTING TO THE SERVER :{0}", _Settings.ServerIp, Environment.NewLine))
                 .Connect(_Settings.ServerIp, Integer.Parse(_Settings.ServerPort))
-                Dim _Stream As NetworkStream = .GetStream
-                Dim strmWriter As New StreamWriter(_Stream)
-                Dim strmReader As New StreamReader(_Stream)
+                Dim stream As NetworkStream = .GetStream
+                Dim strmWriter As New StreamWriter(stream)
+                Dim strmReader As New StreamReader(stream)
                 Dim cmd As String
                 Dim HasError As Boolean
 
@@ -89,7 +89,7 @@ Public Class ImapPlugin : Implements IMailNotifyPlugin
 
                 strmWriter.Close()
                 strmReader.Close()
-                _Stream.Close()
+                stream.Close()
                 .Close()
             End With
         Catch ex As Exception

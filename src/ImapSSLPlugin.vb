@@ -41,11 +41,11 @@ Public Class ImapSSLPlugin : Implements IMailNotifyPlugin
             With client
                 ShowStatus(String.Format("{1}CONNECTING TO THE SERVER :{0}", _Settings.ServerIp, Environment.NewLine))
                 .Connect(_Settings.ServerIp, Integer.Parse(_Settings.ServerPort))
-                Dim _Stream As New SslStream(.GetStream)
-                _Stream.AuthenticateAsClient(_Settings.ServerIp)
+                Dim stream As New SslStream(.GetStream)
+                stream.AuthenticateAsClient(_Settings.ServerIp)
 
-                Dim strmWriter As New StreamWriter(_Stream)
-                Dim strmReader As New StreamReader(_Stream)
+                Dim strmWriter As New StreamWriter(stream)
+                Dim strmReader As New StreamReader(stream)
                 Dim cmd As String
                 Dim HasError As Boolean
 
@@ -92,7 +92,7 @@ Public Class ImapSSLPlugin : Implements IMailNotifyPlugin
 
                 strmWriter.Close()
                 strmReader.Close()
-                _Stream.Close()
+                stream.Close()
                 .Close()
             End With
         Catch ex As Exception

@@ -42,9 +42,9 @@ Public Class POP3Plugin : Implements IMailNotifyPlugin
             With client
                 ShowStatus(String.Format("{1}CONNECTING TO THE SERVER :{0}", _Settings.ServerIp, Environment.NewLine))
                 .Connect(_Settings.ServerIp, Integer.Parse(_Settings.ServerPort))
-                Dim _Stream As NetworkStream = .GetStream
-                Dim strmWriter As New StreamWriter(_Stream)
-                Dim strmReader As New StreamReader(_Stream)
+                Dim stream As NetworkStream = .GetStream
+                Dim strmWriter As New StreamWriter(stream)
+                Dim strmReader As New StreamReader(stream)
                 Dim cmd As String
                 Dim HasError As Boolean
 
@@ -65,7 +65,7 @@ Public Class POP3Plugin : Implements IMailNotifyPlugin
                 If Not HasError Then
                     'SEND PASSWORD
                     cmd = String.Format("PASS {0}", _Settings.Password)
-                    ShowStatus(String.Format("COMMAND : PASS ************"))
+                    ShowStatus("COMMAND : PASS ************")
                     strmWriter.WriteLine(cmd)
                     strmWriter.Flush()
                 End If
@@ -99,7 +99,7 @@ Public Class POP3Plugin : Implements IMailNotifyPlugin
 
                 strmWriter.Close()
                 strmReader.Close()
-                _Stream.Close()
+                stream.Close()
                 .Close()
             End With
         Catch ex As Exception

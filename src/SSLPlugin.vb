@@ -41,10 +41,10 @@ Public Class SSLPlugin : Implements IMailNotifyPlugin
         Try
             With client
                 .Connect(_Settings.ServerIp, Integer.Parse(_Settings.ServerPort))
-                Dim _Stream As New SslStream(.GetStream)
-                _Stream.AuthenticateAsClient(_Settings.ServerIp)
-                Dim strmWriter As New StreamWriter(_Stream)
-                Dim strmReader As New StreamReader(_Stream)
+                Dim stream As New SslStream(.GetStream)
+                stream.AuthenticateAsClient(_Settings.ServerIp)
+                Dim strmWriter As New StreamWriter(stream)
+                Dim strmReader As New StreamReader(stream)
                 Dim HasError As Boolean
 
                 'get response
@@ -82,7 +82,7 @@ Public Class SSLPlugin : Implements IMailNotifyPlugin
 
                 strmWriter.Close()
                 strmReader.Close()
-                _Stream.Close()
+                stream.Close()
                 .Close()
             End With
         Catch ex As Exception

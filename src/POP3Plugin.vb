@@ -127,7 +127,7 @@ Public Class POP3Plugin : Implements IMailNotifyPlugin
         ShowStatus(String.Format("RESPONSE :{0}", Status))
         Dim HasError As Boolean = False
         Try
-            If Status.IndexOf("+OK") >= -1 AndAlso Status.IndexOf("-ERR") >= 0 Then
+            If Status.IndexOf("-ERR") >= 0 Then
                 ErrorHandler(New Exception(Status.Split(" "c)(1)))
                 HasError = True
             End If

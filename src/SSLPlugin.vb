@@ -109,7 +109,7 @@ Public Class SSLPlugin : Implements IMailNotifyPlugin
     Private Function CheckError(ByVal Status As String) As Boolean
         Dim HasError As Boolean = False
         Try
-            If Status.IndexOf("+OK") >= -1 AndAlso Status.IndexOf("-ERR") >= 0 Then
+            If Status.IndexOf("-ERR") >= 0 Then
                 'ERROR
                 ErrorHandler(New Exception(Status.Split(" "c)(1)))
                 HasError = True
